@@ -164,6 +164,10 @@ Public Class Form1
 	Private Sub stopRec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles stopRec.Click
 		cBuff.Stop()
 		isRecording = False
+		' This wakes checkD, which blocks on this event between notifications, and waits for it to
+		' end, so that only this thread writes the rest of the audio and the header.
+		NotificationEvent.Set()
+		th.Join()
 		' Remaining audio is saved first so SampleCount is final before the header is patched.
 		saveRecord()
 		' Offset 4 holds the RIFF size, which is the data bytes plus the 36 header bytes after
@@ -176,8 +180,6 @@ Public Class Form1
 		Writer.Close()
 		Writer = Nothing
 		WaveFile = Nothing
-		' This wakes checkD, which blocks on this event between notifications.
-		NotificationEvent.Set()
 		Rec.Enabled = True
 		stopRec.Enabled = False
 	End Sub
@@ -204,8 +206,9 @@ Public Class Form1
 			readPos += captureBufferSize
 		End If
 
-		' Only whole chunks are copied. A result of 0 means no full chunk is ready yet.
-		readPos -= (readPos Mod notifySize)
+		' While recording only whole chunks are copied, and a result of 0 means no full chunk is
+		' ready yet. After Stop the last part of a chunk is copied too.
+		If isRecording Then readPos -= (readPos Mod notifySize)
 
 		If 0 = readPos Then
 			Exit Sub
@@ -233,7 +236,12 @@ Public Class Form1
 			guide(c2) = c.DriverGuid
 			c2 = c2 + 1
 		Next
-		ComboBox1.SelectedIndex = 0
+		If q.Count > 0 Then ComboBox1.SelectedIndex = 0 Else Rec.Enabled = False
+	End Sub
+
+	Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
+		' Closing while recording stops it as Stop does, so the file is completed and checkD ends.
+		If isRecording Then stopRec_Click(sender, e)
 	End Sub
 
 End Class

@@ -102,7 +102,7 @@ Namespace Microsoft.DirectX.DirectSound
 			filler.Start()
 		End Sub
 
-		' Captures as many bytes as the format's rate says are due since Start, signalling each
+		' Captures the whole frames that the format's rate says are due since Start, signalling each
 		' notification offset that the fill passes.
 		Private Sub Fill(ByVal source As Byte(), ByVal looping As Boolean)
 			Dim clock As Stopwatch = Stopwatch.StartNew()
@@ -112,6 +112,7 @@ Namespace Microsoft.DirectX.DirectSound
 				SyncLock Me
 					If Not running Then Exit Do
 					Dim due As Long = clock.ElapsedMilliseconds * format.AverageBytesPerSecond \ 1000
+					due -= due Mod format.BlockAlign
 					Do While running AndAlso captured < due
 						data(position) = If(captured < source.Length, source(captured), CByte(0))
 						Dim signal As EventWaitHandle = Nothing

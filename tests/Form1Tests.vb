@@ -53,11 +53,13 @@ Public Class Form1Tests
 		Assert.Equal(0, form.ComboBox1.SelectedIndex)
 	End Sub
 
-	' The second case fills the 16-chunk circular buffer (2 s) and goes on past its end.
+	' The second case fills the 16-chunk circular buffer (2 s) and goes on past its end; the third
+	' closes the window instead of pressing Stop.
 	<Theory>
-	<InlineData(8000, 1, 8, 1024, 1200)>
-	<InlineData(44100, 2, 16, 22048, 2600)>
-	Public Sub RecordWritesTheSecondDeviceAsACompleteWave(ByVal rate As Integer, ByVal channels As Short, ByVal bits As Short, ByVal chunk As Integer, ByVal milliseconds As Integer)
+	<InlineData(8000, 1, 8, 1200, False)>
+	<InlineData(44100, 2, 16, 2600, False)>
+	<InlineData(11025, 2, 8, 700, True)>
+	Public Sub RecordWritesTheSecondDeviceAsACompleteWave(ByVal rate As Integer, ByVal channels As Short, ByVal bits As Short, ByVal milliseconds As Integer, ByVal close As Boolean)
 		form.ComboBox1.SelectedIndex = 1
 		form.GroupBox1.Controls.Cast(Of RadioButton)().Single(Function(r) r.Text = rate.ToString()).Checked = True
 		form.canali1.Checked = (channels = 1)
@@ -70,7 +72,7 @@ Public Class Form1Tests
 			Application.DoEvents()
 			Threading.Thread.Sleep(20)
 		Loop
-		form.stopRec.PerformClick()
+		If close Then form.Close() Else form.stopRec.PerformClick()
 
 		Assert.True(form.Rec.Enabled)
 		Dim bytes As Byte() = File.ReadAllBytes(wave)
@@ -86,7 +88,7 @@ Public Class Form1Tests
 		Assert.Equal("data", New String(header.ReadChars(4)))
 		Dim size As Integer = header.ReadInt32()
 		Assert.Equal(bytes.Length - 44, size)
-		Assert.True(size > 0 AndAlso size Mod chunk = 0, "data size " & size)
+		Assert.True(size > 0 AndAlso size Mod blockAlign = 0, "data size " & size)
 		Assert.Equal(File.ReadAllBytes(sources(1)).Take(size), bytes.Skip(44))
 	End Sub
 
