@@ -121,27 +121,27 @@ Public Class Form1
 	End Sub
 
 	Sub CreateRIFF(ByVal filename As String, ByVal inputFormat As WaveFormat)
-		Dim top As Int32
-		Dim dati As Short
+		Dim formatSize As Int32
+		Dim formatTag As Short
 		WaveFile = New FileStream(filename, FileMode.Create)
 		Writer = New BinaryWriter(WaveFile)
 		Dim RIFF_MARKER() As Char = {"R"c, "I"c, "F"c, "F"c}
 		Dim FORMAT() As Char = {"W"c, "A"c, "V"c, "E"c}
 		Dim FORMAT_MARKER() As Char = {"f"c, "m"c, "t"c, " "c}
 		Dim DATA_MARKER() As Char = {"d"c, "a"c, "t"c, "a"c}
-		dati = 1
-		top = 16
+		formatTag = WaveFormatTag.Pcm
+		formatSize = 16
 		Dim file_size As Int32 = 0
-		Dim completo As Short = 0
+		Dim blockAlign As Short = 0
 
 		' This is bytes per frame, the same value as BlockAlign.
 		If 8 = inputFormat.BitsPerSample And 1 = inputFormat.Channels Then
-			completo = 1
+			blockAlign = 1
 		ElseIf (8 = inputFormat.BitsPerSample And 2 = inputFormat.Channels) Or _
 		 (16 = inputFormat.BitsPerSample And 1 = inputFormat.Channels) Then
-			completo = 2
+			blockAlign = 2
 		ElseIf 16 = inputFormat.BitsPerSample And 2 = inputFormat.Channels Then
-			completo = 4
+			blockAlign = 4
 		End If
 
 		Writer.Write(RIFF_MARKER)
@@ -149,12 +149,12 @@ Public Class Form1
 		Writer.Write(file_size)
 		Writer.Write(FORMAT)
 		Writer.Write(FORMAT_MARKER)
-		Writer.Write(top)
-		Writer.Write(dati)
+		Writer.Write(formatSize)
+		Writer.Write(formatTag)
 		Writer.Write(inputFormat.Channels)
 		Writer.Write(inputFormat.SamplesPerSecond)
 		Writer.Write(inputFormat.AverageBytesPerSecond)
-		Writer.Write(completo)
+		Writer.Write(blockAlign)
 		Writer.Write(inputFormat.BitsPerSample)
 		Writer.Write(DATA_MARKER)
 		' The data size is written as zero and patched in stopRec_Click.
