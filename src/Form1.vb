@@ -42,19 +42,19 @@ Public Class Form1
 
 	Private Sub Rec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Rec.Click
 
-		Dim quanti, chann, freq1234 As Integer
+		Dim bits, chann, frequency As Integer
 		Dim recordBuffDesc As CaptureBufferDescription
 		Dim recordFormat As WaveFormat
-		Dim q As DialogResult
+		Dim result As DialogResult
 
 
-		quanti = IIf(bit1.Checked, 8, 16)
+		bits = IIf(bit1.Checked, 8, 16)
 		chann = IIf(canali1.Checked, 1, 2)
-		If freq1.Checked = True Then freq1234 = 48000
-		If freq2.Checked = True Then freq1234 = 44100
-		If freq3.Checked = True Then freq1234 = 22050
-		If freq4.Checked = True Then freq1234 = 11025
-		If freq5.Checked = True Then freq1234 = 8000
+		If freq1.Checked = True Then frequency = 48000
+		If freq2.Checked = True Then frequency = 44100
+		If freq3.Checked = True Then frequency = 22050
+		If freq4.Checked = True Then frequency = 11025
+		If freq5.Checked = True Then frequency = 8000
 
 		Rec.Enabled = False
 		stopRec.Enabled = True
@@ -63,9 +63,9 @@ Public Class Form1
 		Dim cDevice As New Capture(guide(ComboBox1.SelectedIndex))
 
 		'creazione del formato input
-		recordFormat.BitsPerSample = quanti
+		recordFormat.BitsPerSample = bits
 		recordFormat.Channels = chann
-		recordFormat.SamplesPerSecond = freq1234
+		recordFormat.SamplesPerSecond = frequency
 		recordFormat.BlockAlign = recordFormat.Channels * (recordFormat.BitsPerSample / 8)
 		recordFormat.AverageBytesPerSecond = recordFormat.BlockAlign * recordFormat.SamplesPerSecond
 
@@ -74,9 +74,9 @@ Public Class Form1
 		'creazione della descrizione del buffer
 		recordBuffDesc.Format = recordFormat
 
-		q = SaveD.ShowDialog()
+		result = SaveD.ShowDialog()
 
-		Select Case q
+		Select Case result
 			Case DialogResult.OK, DialogResult.Yes
 				CreateRIFF(SaveD.FileName, recordFormat)
 
@@ -227,16 +227,16 @@ Public Class Form1
 
 
 	Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-		Dim q As New CaptureDevicesCollection
-		ReDim guide(q.Count)
-		Dim c2 As Integer
-		For Each c As DeviceInformation In q
-			ComboBox1.Items.Add(c.Description)
+		Dim devices As New CaptureDevicesCollection
+		ReDim guide(devices.Count)
+		Dim index As Integer
+		For Each device As DeviceInformation In devices
+			ComboBox1.Items.Add(device.Description)
 			' guide uses the same order as ComboBox1, so SelectedIndex picks the matching device.
-			guide(c2) = c.DriverGuid
-			c2 = c2 + 1
+			guide(index) = device.DriverGuid
+			index = index + 1
 		Next
-		If q.Count > 0 Then ComboBox1.SelectedIndex = 0 Else Rec.Enabled = False
+		If devices.Count > 0 Then ComboBox1.SelectedIndex = 0 Else Rec.Enabled = False
 	End Sub
 
 	Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
