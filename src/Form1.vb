@@ -38,7 +38,7 @@ Public Class Form1
 	'numero di notifiche per il buffer di cattura
 	Const nNotification As Integer = 16
 
-	Private guide() As Guid
+	Private deviceGuids() As Guid
 
 	Private Sub Rec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Rec.Click
 
@@ -60,7 +60,7 @@ Public Class Form1
 		stopRec.Enabled = True
 
 		'creazione del device di cattura
-		Dim cDevice As New Capture(guide(ComboBox1.SelectedIndex))
+		Dim cDevice As New Capture(deviceGuids(ComboBox1.SelectedIndex))
 
 		'creazione del formato input
 		recordFormat.BitsPerSample = bits
@@ -228,12 +228,12 @@ Public Class Form1
 
 	Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		Dim devices As New CaptureDevicesCollection
-		ReDim guide(devices.Count)
+		ReDim deviceGuids(devices.Count)
 		Dim index As Integer
 		For Each device As DeviceInformation In devices
 			ComboBox1.Items.Add(device.Description)
-			' guide uses the same order as ComboBox1, so SelectedIndex picks the matching device.
-			guide(index) = device.DriverGuid
+			' deviceGuids uses the same order as ComboBox1, so SelectedIndex picks the matching device.
+			deviceGuids(index) = device.DriverGuid
 			index = index + 1
 		Next
 		If devices.Count > 0 Then ComboBox1.SelectedIndex = 0 Else Rec.Enabled = False
