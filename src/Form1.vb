@@ -28,7 +28,7 @@ Public Class Form1
 	'file wave
 	Private WaveFile As FileStream = Nothing
 	Private Writer As BinaryWriter = Nothing
-	Private SampleCount As Integer = 0
+	Private DataSize As Integer = 0
 
 
 	'variabile per determinare se è stata premuto il pulsante stop
@@ -81,7 +81,7 @@ Public Class Form1
 				CreateRIFF(SaveD.FileName, recordFormat)
 
 				'----------------------------------------------------
-				SampleCount = 0
+				DataSize = 0
 				NextCaptureOffset = 0
 				' A chunk is about 1/8 second of audio and never less than 1024 bytes. It is then
 				' cut to whole sample frames. For example, 44100 Hz stereo 16-bit gives 176400/8 =
@@ -168,15 +168,15 @@ Public Class Form1
 		' end, so that only this thread writes the rest of the audio and the header.
 		NotificationEvent.Set()
 		th.Join()
-		' Remaining audio is saved first so SampleCount is final before the header is patched.
+		' Remaining audio is saved first so DataSize is final before the header is patched.
 		saveRecord()
 		' Offset 4 holds the RIFF size, which is the data bytes plus the 36 header bytes after
 		' that field.
 		Writer.Seek(4, SeekOrigin.Begin)
-		Writer.Write(SampleCount + 36)
+		Writer.Write(DataSize + 36)
 		' Offset 40 holds the data chunk size in the 44-byte header.
 		Writer.Seek(40, SeekOrigin.Begin)
-		Writer.Write(SampleCount)
+		Writer.Write(DataSize)
 		Writer.Close()
 		Writer = Nothing
 		WaveFile = Nothing
@@ -218,7 +218,7 @@ Public Class Form1
 
 		'scrive il contenuto in un file
 		Writer.Write(arrayByte, 0, arrayByte.Length)
-		SampleCount += arrayByte.Length
+		DataSize += arrayByte.Length
 		NextCaptureOffset += arrayByte.Length
 		' This keeps the offset inside the circular buffer.
 		NextCaptureOffset = (NextCaptureOffset Mod captureBufferSize)
