@@ -15,7 +15,7 @@ Public Class Form1
 
 	End Sub
 
-	Private th As New Thread(AddressOf checkD)
+	Private th As New Thread(AddressOf saveOnNotification)
 	Public PositionNotify(nNotification) As BufferPositionNotify
 	Public appNotify As Notify
 	Public NotificationEvent As AutoResetEvent = Nothing
@@ -111,7 +111,7 @@ Public Class Form1
 
 				isRecording = True
 				cBuff.Start(True)
-				th = New Thread(AddressOf checkD)
+				th = New Thread(AddressOf saveOnNotification)
 				th.Start()
 			Case Else
 				Rec.Enabled = True
@@ -164,7 +164,7 @@ Public Class Form1
 	Private Sub stopRec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles stopRec.Click
 		cBuff.Stop()
 		isRecording = False
-		' This wakes checkD, which blocks on this event between notifications, and waits for it to
+		' This wakes saveOnNotification, which blocks on this event between notifications, and waits for it to
 		' end, so that only this thread writes the rest of the audio and the header.
 		NotificationEvent.Set()
 		th.Join()
@@ -184,7 +184,7 @@ Public Class Form1
 		stopRec.Enabled = False
 	End Sub
 
-	Sub checkD()
+	Sub saveOnNotification()
 		Do While (isRecording = True)
 			'aspetta la notifica
 			NotificationEvent.WaitOne(-1, True)
@@ -240,7 +240,7 @@ Public Class Form1
 	End Sub
 
 	Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
-		' Closing while recording stops it as Stop does, so the file is completed and checkD ends.
+		' Closing while recording stops it as Stop does, so the file is completed and saveOnNotification ends.
 		If isRecording Then stopRec_Click(sender, e)
 	End Sub
 
