@@ -187,7 +187,7 @@ Public Class Form1
 	Sub saveOnNotification()
 		Do While (isRecording = True)
 			'aspetta la notifica
-			NotificationEvent.WaitOne(-1, True)
+			NotificationEvent.WaitOne(Timeout.Infinite, True)
 			saveRecord()
 		Loop
 	End Sub
