@@ -164,8 +164,8 @@ Public Class Form1
 	Private Sub stopRec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles stopRec.Click
 		cBuff.Stop()
 		isRecording = False
-		' This wakes saveOnNotification, which blocks on this event between notifications, and waits for it to
-		' end, so that only this thread writes the rest of the audio and the header.
+		' This wakes saveOnNotification, which blocks on this event between notifications, and waits
+		' for it to end, so that only this thread writes the rest of the audio and the header.
 		NotificationEvent.Set()
 		th.Join()
 		' Remaining audio is saved first so DataSize is final before the header is patched.
@@ -240,7 +240,8 @@ Public Class Form1
 	End Sub
 
 	Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
-		' Closing while recording stops it as Stop does, so the file is completed and saveOnNotification ends.
+		' Closing while recording stops it as Stop does, so the file is completed and
+		' saveOnNotification ends.
 		If isRecording Then stopRec_Click(sender, e)
 	End Sub
 
